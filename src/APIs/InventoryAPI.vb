@@ -9,6 +9,7 @@ Namespace APIs
     <ServiceContract()>
     Public Class InventoryAPI
 
+        <OperationContract()>
         <WebGet(UriTemplate:="")>
         Public Function [Get]() As IQueryable(Of InventoryDTO)
             ' A new list is built on every call, so no change survives between requests.
